@@ -472,7 +472,7 @@ Public Class F_Main
 #Region "==翻訳エンジン"
     '言語リストの取得（microsoft形式の文字列返し）
     Public Function GetLanguages() As String
-        Dim url As String = "http://api.microsofttranslator.com/V2/Http.svc/GetLanguagesForTranslate"
+        Dim url As String = My.Settings.S_TranslatorURL & "/V2/Http.svc/GetLanguagesForTranslate"
         Dim wc As New WebClient()
         wc.Headers.Add("Authorization:" + token)
         Try
@@ -505,7 +505,7 @@ Public Class F_Main
 
     '各言語の名称を取得
     Public Function GetLanguagesNames(ByVal lang As String) As String
-        Dim url As String = "http://api.microsofttranslator.com/V1/Http.svc/GetLanguageNames"
+        Dim url As String = My.Settings.S_TranslatorURL & "/V1/Http.svc/GetLanguageNames"
         Dim wc As New WebClient()
         wc.Headers.Add("Authorization:" + token)
         Try
@@ -525,7 +525,7 @@ Public Class F_Main
 
     '読み上げできる言語リストの取得
     Public Function GetLanguagesForSpeak() As String
-        Dim url As String = "http://api.microsofttranslator.com/V2/Http.svc/GetLanguagesForSpeak"
+        Dim url As String = My.Settings.S_TranslatorURL & "/V2/Http.svc/GetLanguagesForSpeak"
         Dim wc As New WebClient()
         wc.Headers.Add("Authorization:" + token)
         Try
@@ -557,7 +557,7 @@ Public Class F_Main
         If LenB(T_text) > 1700 Then T_text = Mid(T_text, 1, 1700)
 
         '処理開始
-        Dim url As String = "http://api.microsofttranslator.com/V2/Http.svc/Translate"
+        Dim url As String = My.Settings.S_TranslatorURL & "/V2/Http.svc/Translate"
         Dim wc As New WebClient()
         wc.Headers.Add("Authorization:" + token)
         Try
@@ -581,7 +581,7 @@ Public Class F_Main
 
     '文字列の言語を検知
     Public Function Detect(ByVal T_text As String) As String
-        Dim url As String = "http://api.microsofttranslator.com/V2/Http.svc/Detect"
+        Dim url As String = My.Settings.S_TranslatorURL & "/V2/Http.svc/Detect"
         Dim wc As New WebClient()
         wc.Headers.Add("Authorization:" + token)
 
@@ -616,7 +616,7 @@ Public Class F_Main
         ' character.
         SText = Replace(SText, "&", " and ")
 
-        Dim url As String = "http://api.microsofttranslator.com/V2/Http.svc/Speak"
+        Dim url As String = My.Settings.S_TranslatorURL & "/V2/Http.svc/Speak"
         Dim wc As New WebClient()
         wc.Headers.Add("Authorization:" + token)
         Dim fs As FileStream
@@ -734,6 +734,7 @@ Public Class F_Main
     Private Sub F_Main_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         Me.Visible = False
         If TaskMenu.Visible = False Then Exit Sub
+        e.Cancel = True
     End Sub
 
     '環境設定
@@ -830,7 +831,7 @@ Public Class F_Main
     ''' open the settings.
     ''' </summary>
     Public Sub GetToken()
-        Dim url As String = "https://datamarket.accesscontrol.windows.net/v2/OAuth2-13"
+        Dim url As String = My.Settings.S_TokenURL
         Dim wc As New WebClient()
         Dim pv As New NameValueCollection()
         pv.Add("client_id", Client_ID)
@@ -861,7 +862,7 @@ Public Class F_Main
     Private Sub TSM_CheckUpdates_Click(sender As Object, e As EventArgs) Handles TSM_CheckUpdates.Click
         'URLの設定
         Dim vwork As String = ""
-        Dim versionURL As String = "http://updates.example/clipboardtranslator/version.txt"
+        Dim versionURL As String = My.Settings.S_VersionURL
 
         'HTTPを開始
         Dim request As HttpWebRequest = HttpWebRequest.Create(versionURL)

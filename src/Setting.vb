@@ -149,7 +149,7 @@ Public Class Setting
         ' Entered credentials must obtain a token before anything is saved. On failure the handler
         ' exits and no setting changes.
         If (Me.CB_Regist.Checked = False) Then 'checkcode
-            Dim url = "https://datamarket.accesscontrol.windows.net/v2/OAuth2-13"
+            Dim url = My.Settings.S_TokenURL
             Dim client As New System.Net.WebClient
             Dim data As New Specialized.NameValueCollection
             data.Add("client_id", Me.TB_ClientID.Text)
@@ -261,7 +261,7 @@ Public Class Setting
             Me.TB_ClientID.SelectAll()
             Exit Sub
         End If
-        Dim url = "https://datamarket.accesscontrol.windows.net/v2/OAuth2-13"
+        Dim url = My.Settings.S_TokenURL
         Dim client As New System.Net.WebClient
         Dim data As New Specialized.NameValueCollection
         data.Add("client_id", Me.TB_ClientID.Text)
