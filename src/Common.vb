@@ -8,7 +8,7 @@ Public Module Common
     Public Client_Secret As String = "YOUR_CLIENT_SECRET"
 
     ' "date,times,characters" of the unregistered quota, kept across restarts.
-    Public RunInfo As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData, Environment.SpecialFolderOption.Create), "ClipBoardTranslator.RunInfo")
+    Public RunInfo As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData), "ClipBoardTranslator")).FullName, "RunInfo.txt")
     Public RunDay As String = CStr(Today)
     Public RunTimes As Integer = 0
     Public RunCharacter As Integer = 0

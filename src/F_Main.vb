@@ -663,9 +663,9 @@ Public Class F_Main
             ' in the speakable list, otherwise English. The result is False.
             For L1 As Integer = 0 To L.Count - 1
                 Dim L2() As String = Split(L(L1), ",")
-                ' Rows with an empty speak column, such as "all", are skipped.
-                If L2(1) = "" Then Continue For
-                If Mid(Threading.Thread.CurrentThread.CurrentUICulture.Name, 1, 2) = Mid(L2(1), 1, 2) Then
+                ' Rows with an empty speak column, such as "all", never match; the last row still
+                ' falls back to English.
+                If L2(1) <> "" AndAlso Mid(Threading.Thread.CurrentThread.CurrentUICulture.Name, 1, 2) = Mid(L2(1), 1, 2) Then
                     '音声データの作成
                     SpeakData = wc.DownloadData(url & "?appid=&text=" & URLChange(ex.Message) & "&language=" & L2(1) & "&options=" & My.Settings.S_SpeakQuality)
                     Exit For

@@ -12,9 +12,10 @@ Public Class ScriptControl
     End Property
 
     ' UTF-8 percent-encoding of everything but letters, digits and ;,/?:@&=+$-_.!~*'()#
+    ' (VB's Replace hands on Nothing for an empty text).
     Public Function encodeURI(ByVal uri As String) As String
         Dim sb As New Text.StringBuilder()
-        For Each b As Byte In Text.Encoding.UTF8.GetBytes(uri)
+        For Each b As Byte In Text.Encoding.UTF8.GetBytes(If(uri, ""))
             Dim c As Char = ChrW(b)
             If (b < 128 AndAlso Char.IsLetterOrDigit(c)) OrElse ";,/?:@&=+$-_.!~*'()#".IndexOf(c) >= 0 Then
                 sb.Append(c)

@@ -84,12 +84,10 @@ static long wav_length(FILE *f)
             rate = fmt[8] | fmt[9] << 8 | fmt[10] << 16 | (uint32_t)fmt[11] << 24;
             fseek(f, size - 16 + (size & 1), SEEK_CUR);
         } else if (!memcmp(c, "data", 4)) {
-            /* espeak-ng writes 0x7fffffff here when it streams to a pipe */
-            if (size == 0x7fffffff || size == 0xffffffff) {
-                long here = ftell(f);
-                fseek(f, 0, SEEK_END);
+            long here = ftell(f);
+            fseek(f, 0, SEEK_END);
+            if (size > (uint64_t)(ftell(f) - here))  /* a streamed WAV's open-ended size */
                 size = (uint32_t)(ftell(f) - here);
-            }
             return rate ? (long)((uint64_t)size * 1000 / rate) : -1;
         } else {
             fseek(f, size + (size & 1), SEEK_CUR);

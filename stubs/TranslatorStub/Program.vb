@@ -173,7 +173,11 @@ Module Program
             espeak.StandardInput.Close()
             espeak.StandardOutput.BaseStream.CopyTo(wav)
             espeak.WaitForExit()
-            Return wav.ToArray()
+            ' espeak-ng streams to a pipe with open-ended sizes in its 44-byte header: set the real ones.
+            Dim bytes() As Byte = wav.ToArray()
+            BitConverter.GetBytes(bytes.Length - 8).CopyTo(bytes, 4)
+            BitConverter.GetBytes(bytes.Length - 44).CopyTo(bytes, 40)
+            Return bytes
         End Using
     End Function
 End Module
