@@ -108,6 +108,20 @@ Public Class StartTests
     End Sub
 
     <Fact>
+    Public Sub TimersRefreshTheTokenAndRejoinTheChainWithoutCountingACopy()
+        OnUI(Sub()
+                 Dim f As F_Main = Program()
+                 token = ""
+                 Raise(f, "T_Token_Tick", EventArgs.Empty)
+                 Assert.True(WaitFor(Function() token <> ""))
+                 ClpBrd = "before"
+                 Raise(f, "T_Chain_Tick", EventArgs.Empty)
+                 Assert.True(WaitFor(Function() Not f.chain))
+                 Assert.Equal("before", ClpBrd)
+             End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ExitClosesTheProgramAndDeletesTheSoundFiles()
         OnUI(Sub()
                  Dim f As F_Main = Program()

@@ -30,6 +30,8 @@ Module UI
         t.SetApartmentState(ApartmentState.STA)
         t.IsBackground = True
         t.Start()
+        ' End the program while X is still there; its tray icon would otherwise be finalized later.
+        AddHandler AppDomain.CurrentDomain.ProcessExit, Sub() OnUI(AddressOf Restart)
         Return t
     End Function
 
