@@ -1,13 +1,14 @@
-Imports System.IO
-Imports System.Net
-Imports System.Text
-Imports System.Text.RegularExpressions
-
 ' Stand-in for the Microsoft Translator HTTP API, its token service and the update server, on
 ' 127.0.0.1 for runs and tests here. No package can translate here: it translates and detects
 ' with the small glossary in stubs/glossary.txt (one language a column), speaks through
 ' espeak-ng, and serves the version file as it is on disk.
 ' Usage: mono TranslatorStub.exe port client_id client_secret version_file glossary_file
+
+Imports System.IO
+Imports System.Net
+Imports System.Text
+Imports System.Text.RegularExpressions
+
 Module Program
     Private ClientId, ClientSecret, VersionFile As String
     Private Languages() As String
