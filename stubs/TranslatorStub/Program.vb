@@ -48,15 +48,13 @@ Module Program
         Loop
     End Sub
 
-    ' name=value pairs of a query or form body; '+' stands for a space only in a form.
-    Private Function Fields(ByVal text As String, ByVal form As Boolean) As Dictionary(Of String, String)
+    ' name=value pairs of a query or form body, read as a web server reads them: '+' stands for a space.
+    Private Function Fields(ByVal text As String) As Dictionary(Of String, String)
         Dim result As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
         For Each pair As String In text.TrimStart("?"c).Split("&"c)
             Dim i As Integer = pair.IndexOf("="c)
             If i < 0 Then Continue For
-            Dim value As String = pair.Substring(i + 1)
-            If form Then value = value.Replace("+", " ")
-            result(pair.Substring(0, i)) = Uri.UnescapeDataString(value)
+            result(pair.Substring(0, i)) = Uri.UnescapeDataString(pair.Substring(i + 1).Replace("+", " "))
         Next
         Return result
     End Function
@@ -65,7 +63,7 @@ Module Program
         Dim path As String = request.Url.AbsolutePath.ToLowerInvariant()
         If path = "/clipboardtranslator/version.txt" Then Return File.ReadAllBytes(VersionFile)
         If path = "/v2/oauth2-13" AndAlso request.HttpMethod = "POST" Then
-            Dim form = Fields(New StreamReader(request.InputStream).ReadToEnd(), True)
+            Dim form = Fields(New StreamReader(request.InputStream).ReadToEnd())
             If Not form.ContainsKey("client_id") OrElse form("client_id") <> ClientId OrElse
                Not form.ContainsKey("client_secret") OrElse form("client_secret") <> ClientSecret Then
                 status = 400
@@ -85,7 +83,7 @@ Module Program
             Return Encoding.UTF8.GetBytes("invalid token")
         End If
 
-        Dim query = Fields(request.Url.Query, False)
+        Dim query = Fields(request.Url.Query)
         Dim text As String = If(query.ContainsKey("text"), query("text"), "")
         Select Case path
             Case "/v2/http.svc/getlanguagesfortranslate"
