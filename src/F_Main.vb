@@ -136,7 +136,7 @@ Public Class F_Main
             Next
             ' The "all" entry goes first with an empty speak column; the language lookups here and
             ' in GetSpeakData skip rows whose speak column is empty.
-            LMake = "all,,[自動検出],[自动检测],[Automatic detection]" & vbCrLf & Mid(LMake, 1, Len(LMake) - 1)
+            LMake = "all,,[自動検出],[自动检测],[Automatic detection]" & vbCrLf & Mid(LMake, 1, Len(LMake) - 2)
             My.Settings.S_LanguageCode = LMake
 
         Catch ex As Exception
@@ -934,19 +934,19 @@ Public Class F_Main
     '連携ツール
     'ページ翻訳
     Public Function WebPageTranslator(ByVal url As String, ByVal lang As String) As String
-        Dim result As String = "http://www.microsofttranslator.com/bv.aspx?from=&to=" & lang & "&a=" & url
+        Dim result As String = "http://www.microsofttranslator.com/bv.aspx?from=&to=" & lang & "&a=" & Uri.EscapeDataString(url)
         Return result
     End Function
 
     'URLにアポストロフィーなどが入りこんだ場合に対策 
     Public Function URLChange(ByVal url As String) As String
-        ' encodeURI leaves '&' unescaped, which would split the query string. So '&' is first
-        ' turned into a full-width ampersand.
+        ' '&' is sent as a full-width ampersand. encodeURIComponent escapes the rest of the query
+        ' value, '+' and '#' included, so that nothing in it ends or splits the value.
         url = Replace(url, "&", "＆")
         Dim vbs = CreateObject("ScriptControl")
         vbs.Language = "JScript"
         Dim js = vbs.CodeObject
-        URLChange = js.encodeURI(url)
+        URLChange = js.encodeURIComponent(url)
         js = Nothing
         vbs = Nothing
     End Function

@@ -68,10 +68,10 @@ Public Class Setting
             End Select
 
         Next
-        ' Both To lists are Sorted, so index 0 is the entry whose text sorts first, not the first
-        ' line of S_LanguageCode. The From lists keep that entry.
-        Me.CB_TRN1_To.Items.RemoveAt(0)
-        Me.CB_TRN2_To.Items.RemoveAt(0)
+        ' Both To lists are Sorted, so the entry of the first line of S_LanguageCode is found by its
+        ' text, not taken as index 0. The From lists keep that entry.
+        Me.CB_TRN1_To.Items.RemoveAt(Me.CB_TRN1_To.FindStringExact(LangCheck(Split(Lang(0), ",")(0), True)))
+        Me.CB_TRN2_To.Items.RemoveAt(Me.CB_TRN2_To.FindStringExact(LangCheck(Split(Lang(0), ",")(0), True)))
         ' On a DropDownList, setting Text selects only an item with exactly that text, ♪ mark
         ' included, so LangCheck is called with way True. An unknown code gives "" and leaves no
         ' item selected.

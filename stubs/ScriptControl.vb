@@ -1,6 +1,6 @@
 ' Stand-in for the COM ScriptControl (MSScriptControl) that F_Main.URLChange creates: there is
 ' no COM here, so CreateObject("ScriptControl") finds this class by its ProgId. It offers what
-' URLChange uses: Language, CodeObject and JScript's encodeURI.
+' URLChange uses: Language, CodeObject and JScript's encodeURIComponent.
 <Runtime.InteropServices.ProgId("ScriptControl")>
 Public Class ScriptControl
     Public Property Language As String
@@ -11,13 +11,13 @@ Public Class ScriptControl
         End Get
     End Property
 
-    ' UTF-8 percent-encoding of everything but letters, digits and ;,/?:@&=+$-_.!~*'()#
+    ' UTF-8 percent-encoding of everything but letters, digits and -_.!~*'()
     ' (VB's Replace hands on Nothing for an empty text).
-    Public Function encodeURI(ByVal uri As String) As String
+    Public Function encodeURIComponent(ByVal uri As String) As String
         Dim sb As New Text.StringBuilder()
         For Each b As Byte In Text.Encoding.UTF8.GetBytes(If(uri, ""))
             Dim c As Char = ChrW(b)
-            If (b < 128 AndAlso Char.IsLetterOrDigit(c)) OrElse ";,/?:@&=+$-_.!~*'()#".IndexOf(c) >= 0 Then
+            If (b < 128 AndAlso Char.IsLetterOrDigit(c)) OrElse "-_.!~*'()".IndexOf(c) >= 0 Then
                 sb.Append(c)
             Else
                 sb.Append("%" & b.ToString("X2"))

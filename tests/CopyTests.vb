@@ -104,8 +104,8 @@ Public Class CopyTests
                  Dim asked As String = Answer(Sub() CopyTwice("http://example.com/page"), DialogResult.Cancel)
                  Assert.Equal("ClipBoard Translator", asked)
                  Assert.Equal("-", MyProject.Forms.F_Result.TB_Translated.Text)
-                 Assert.Equal("http://www.microsofttranslator.com/bv.aspx?from=&to=ja&a=http://example.com/page",
-                              Program().WebPageTranslator("http://example.com/page", "ja"))
+                 Assert.Equal("http://www.microsofttranslator.com/bv.aspx?from=&to=ja&a=http%3A%2F%2Fexample.com%2Fa%2Bb%3Fq%3D1%26p%3D2%23top",
+                              Program().WebPageTranslator("http://example.com/a+b?q=1&p=2#top", "ja"))
              End Sub)
     End Sub
 End Class

@@ -26,6 +26,7 @@ Public Class ServiceTests
                  Assert.Equal("de", f.Detect("Guten Morgen & danke"))
                  Assert.Equal("ko", f.Detect("안녕하세요"))
                  Assert.Equal("Bonjour, ami ＆ merci", f.RunTrans("en", "fr", "Good morning, friend & thank you"))
+                 Assert.Equal("guten Morgen + hallo #1", f.RunTrans("en", "de", "good morning + hello #1"))
                  Assert.StartsWith("Error Message:", f.RunTrans("en", "xx", "hello"))
                  Dim saved As String = token
                  token = "Bearer expired"
@@ -43,7 +44,15 @@ Public Class ServiceTests
                  Assert.True(f.GetSpeakData("Good morning", "en", 1))
                  Assert.Equal("RIFF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(wav), 0, 4))
                  File.Delete(wav)
-                 Assert.False(f.GetSpeakData("hello", "ht", 1))
+                 ' An Italian display is not speakable and the last language, ht, has no voice:
+                 ' the error is spoken in English.
+                 Dim display As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentUICulture
+                 Threading.Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo("it-IT")
+                 Try
+                     Assert.False(f.GetSpeakData("hello", "ht", 1))
+                 Finally
+                     Threading.Thread.CurrentThread.CurrentUICulture = display
+                 End Try
                  Assert.Equal("RIFF", Text.Encoding.ASCII.GetString(File.ReadAllBytes(wav), 0, 4))
              End Sub)
     End Sub
@@ -132,6 +141,25 @@ Public Class ServiceTests
                      Assert.Equal(Windows.Forms.Application.ExecutablePath, run.GetValue(Windows.Forms.Application.ProductName))
                  End Using
                  Assert.StartsWith("Bearer ", token)
+                 ' Korean regional settings with a Japanese display sort 簡体字中国語 before
+                 ' [自動検出]: still only the automatic entry leaves the target lists.
+                 dialog.Close()
+                 dialog = MyProject.Forms.Setting
+                 Dim thread As Threading.Thread = Threading.Thread.CurrentThread
+                 Dim culture As Globalization.CultureInfo = thread.CurrentCulture, display As Globalization.CultureInfo = thread.CurrentUICulture
+                 thread.CurrentCulture = New Globalization.CultureInfo("ko-KR")
+                 thread.CurrentUICulture = New Globalization.CultureInfo("ja-JP")
+                 Try
+                     dialog.Show()
+                     Dim names = Function(list As ComboBox) list.Items.Cast(Of Object)().Select(Function(i) i.ToString()).ToList()
+                     Dim targets = names(dialog.CB_TRN1_From).Where(Function(n) n <> "[自動検出]").ToList()
+                     Assert.Equal(targets, names(dialog.CB_TRN1_To))
+                     Assert.Equal(targets, names(dialog.CB_TRN2_To))
+                 Finally
+                     dialog.Close()
+                     thread.CurrentCulture = culture
+                     thread.CurrentUICulture = display
+                 End Try
              End Sub)
     End Sub
 End Class
