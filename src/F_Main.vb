@@ -262,12 +262,9 @@ Public Class F_Main
             End If
 
             'URL文字なら遷移（判断はhttp://から）
-            Dim Ans As String
             If Mid(CKey, 1, 7) = "http://" And Not CKey.Contains(vbCrLf) Then
-                ' DialogResult.Cancel has the value 2. Any other result opens the page through the
-                ' web page translator in S_URL_To.
-                Ans = CInt(F_URL.ShowDialog())
-                If CDbl(Ans) = 2 Then Exit Sub
+                ' Any result but Cancel opens the page through the web page translator in S_URL_To.
+                If F_URL.ShowDialog() = DialogResult.Cancel Then Exit Sub
                 Process.Start(WebPageTranslator(CKey, My.Settings.S_URL_To))
                 Exit Sub
             ElseIf Mid(CKey, 1, 8) = "https://" And Not CKey.Contains(vbCrLf) Then
@@ -480,9 +477,7 @@ Public Class F_Main
             Dim SData As Byte()
             SData = wc.DownloadData(url)
             Dim Utf8 As System.Text.Encoding = System.Text.Encoding.UTF8
-            Dim info As String = Utf8.GetString(SData)
-
-            Dim T_Str As String = info
+            Dim T_Str As String = Utf8.GetString(SData)
             ' Mid is 1-based and IndexOf is 0-based, so IndexOf(">") + 2 starts just after the
             ' first '>'. Example: "<a>x" gives index 2 and Mid(s, 4) = "x".
             T_Str = Mid(T_Str, T_Str.IndexOf(">") + 2)
@@ -533,9 +528,7 @@ Public Class F_Main
             Dim SData As Byte()
             SData = wc.DownloadData(url)
             Dim Utf8 As System.Text.Encoding = System.Text.Encoding.UTF8
-            Dim info As String = Utf8.GetString(SData)
-
-            Dim T_Str As String = info
+            Dim T_Str As String = Utf8.GetString(SData)
             T_Str = Mid(T_Str, T_Str.IndexOf(">") + 2)
             T_Str = Replace(T_Str, "<string>", "")
             T_Str = Replace(T_Str, "</string>", ",")
@@ -717,8 +710,7 @@ Public Class F_Main
             html = Trim(Mid(html, 2))
         Loop
 
-        Dim tmp As String = Trim(html)
-        Return tmp
+        Return Trim(html)
     End Function
 #End Region
 
@@ -934,8 +926,7 @@ Public Class F_Main
     '連携ツール
     'ページ翻訳
     Public Function WebPageTranslator(ByVal url As String, ByVal lang As String) As String
-        Dim result As String = "http://www.microsofttranslator.com/bv.aspx?from=&to=" & lang & "&a=" & Uri.EscapeDataString(url)
-        Return result
+        Return "http://www.microsofttranslator.com/bv.aspx?from=&to=" & lang & "&a=" & Uri.EscapeDataString(url)
     End Function
 
     'URLにアポストロフィーなどが入りこんだ場合に対策 

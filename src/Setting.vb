@@ -272,8 +272,7 @@ Public Class Setting
         Try
             ' Any response without an exception counts as success. The token is neither parsed nor
             ' kept here.
-            Dim response As Byte() = client.UploadValues(url, data)
-            Dim responseString As String = Trim(System.Text.Encoding.UTF8.GetString(response))
+            client.UploadValues(url, data)
             F_Result.TopMost = False
             Select Case Mid(Threading.Thread.CurrentThread.CurrentUICulture.Name, 1, 2)
                 Case "ja"
