@@ -796,7 +796,7 @@ Public Class F_Main
         End If
     End Sub
 
-    Private Sub MuteToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMI_Mute.Click
+    Private Sub TSMI_Mute_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TSMI_Mute.Click
         If My.Settings.S_Mute = True Then
             My.Settings.S_Mute = False
             If My.Settings.S_Enable = True Then
@@ -865,8 +865,8 @@ Public Class F_Main
             Cursor.Current = Cursors.WaitCursor
             response = DirectCast(request.GetResponse(), HttpWebResponse)
             Dim enc As System.Text.Encoding = System.Text.Encoding.GetEncoding("UTF-8")
-            Dim objResptream As System.IO.Stream = response.GetResponseStream()
-            Dim srResStream As New System.IO.StreamReader(objResptream, enc)
+            Dim objResStream As System.IO.Stream = response.GetResponseStream()
+            Dim srResStream As New System.IO.StreamReader(objResStream, enc)
             vwork = srResStream.ReadToEnd()
             srResStream.Close()
 

@@ -19,51 +19,51 @@ Public Class Setting
         End If
         Me.TB_ClientID.Text = My.Settings.S_client_id
         Me.TB_ClientSecret.Text = My.Settings.S_client_secret
-        Dim JPF As String()
+        Dim Fields As String()
         Dim Lang As String()
         ' S_LanguageCode holds one language per CRLF line. Each line is a comma list: field 0 is
         ' the code, a non-empty field 1 adds the ♪ mark, and fields 2, 3 and 4 are the names for
         ' ja, zh and other UI cultures. A line with fewer than five fields throws.
         Lang = Split(My.Settings.S_LanguageCode, vbCrLf)
         For i = 0 To Lang.Count - 1
-            JPF = Split(Lang(i), ",")
+            Fields = Split(Lang(i), ",")
             Select Case Mid(Threading.Thread.CurrentThread.CurrentUICulture.Name, 1, 2)
                 Case "ja"
-                    If (JPF(1) <> "") Then
-                        Me.CB_TRN1_From.Items.Add(New ComboItem(JPF(0), JPF(2) & "♪"))
-                        Me.CB_TRN1_To.Items.Add(New ComboItem(JPF(0), JPF(2) & "♪"))
-                        Me.CB_TRN2_From.Items.Add(New ComboItem(JPF(0), JPF(2) & "♪"))
-                        Me.CB_TRN2_To.Items.Add(New ComboItem(JPF(0), JPF(2) & "♪"))
+                    If (Fields(1) <> "") Then
+                        Me.CB_TRN1_From.Items.Add(New ComboItem(Fields(0), Fields(2) & "♪"))
+                        Me.CB_TRN1_To.Items.Add(New ComboItem(Fields(0), Fields(2) & "♪"))
+                        Me.CB_TRN2_From.Items.Add(New ComboItem(Fields(0), Fields(2) & "♪"))
+                        Me.CB_TRN2_To.Items.Add(New ComboItem(Fields(0), Fields(2) & "♪"))
                     Else
-                        Me.CB_TRN1_From.Items.Add(New ComboItem(JPF(0), JPF(2)))
-                        Me.CB_TRN1_To.Items.Add(New ComboItem(JPF(0), JPF(2)))
-                        Me.CB_TRN2_From.Items.Add(New ComboItem(JPF(0), JPF(2)))
-                        Me.CB_TRN2_To.Items.Add(New ComboItem(JPF(0), JPF(2)))
+                        Me.CB_TRN1_From.Items.Add(New ComboItem(Fields(0), Fields(2)))
+                        Me.CB_TRN1_To.Items.Add(New ComboItem(Fields(0), Fields(2)))
+                        Me.CB_TRN2_From.Items.Add(New ComboItem(Fields(0), Fields(2)))
+                        Me.CB_TRN2_To.Items.Add(New ComboItem(Fields(0), Fields(2)))
                     End If
                 Case "zh"
-                    If (JPF(1) <> "") Then
-                        Me.CB_TRN1_From.Items.Add(New ComboItem(JPF(0), JPF(3) & "♪"))
-                        Me.CB_TRN1_To.Items.Add(New ComboItem(JPF(0), JPF(3) & "♪"))
-                        Me.CB_TRN2_From.Items.Add(New ComboItem(JPF(0), JPF(3) & "♪"))
-                        Me.CB_TRN2_To.Items.Add(New ComboItem(JPF(0), JPF(3) & "♪"))
+                    If (Fields(1) <> "") Then
+                        Me.CB_TRN1_From.Items.Add(New ComboItem(Fields(0), Fields(3) & "♪"))
+                        Me.CB_TRN1_To.Items.Add(New ComboItem(Fields(0), Fields(3) & "♪"))
+                        Me.CB_TRN2_From.Items.Add(New ComboItem(Fields(0), Fields(3) & "♪"))
+                        Me.CB_TRN2_To.Items.Add(New ComboItem(Fields(0), Fields(3) & "♪"))
                     Else
-                        Me.CB_TRN1_From.Items.Add(New ComboItem(JPF(0), JPF(3)))
-                        Me.CB_TRN1_To.Items.Add(New ComboItem(JPF(0), JPF(3)))
-                        Me.CB_TRN2_From.Items.Add(New ComboItem(JPF(0), JPF(3)))
-                        Me.CB_TRN2_To.Items.Add(New ComboItem(JPF(0), JPF(3)))
+                        Me.CB_TRN1_From.Items.Add(New ComboItem(Fields(0), Fields(3)))
+                        Me.CB_TRN1_To.Items.Add(New ComboItem(Fields(0), Fields(3)))
+                        Me.CB_TRN2_From.Items.Add(New ComboItem(Fields(0), Fields(3)))
+                        Me.CB_TRN2_To.Items.Add(New ComboItem(Fields(0), Fields(3)))
                     End If
 
                 Case Else
-                    If (JPF(1) <> "") Then
-                        Me.CB_TRN1_From.Items.Add(New ComboItem(JPF(0), JPF(4) & "♪"))
-                        Me.CB_TRN1_To.Items.Add(New ComboItem(JPF(0), JPF(4) & "♪"))
-                        Me.CB_TRN2_From.Items.Add(New ComboItem(JPF(0), JPF(4) & "♪"))
-                        Me.CB_TRN2_To.Items.Add(New ComboItem(JPF(0), JPF(4) & "♪"))
+                    If (Fields(1) <> "") Then
+                        Me.CB_TRN1_From.Items.Add(New ComboItem(Fields(0), Fields(4) & "♪"))
+                        Me.CB_TRN1_To.Items.Add(New ComboItem(Fields(0), Fields(4) & "♪"))
+                        Me.CB_TRN2_From.Items.Add(New ComboItem(Fields(0), Fields(4) & "♪"))
+                        Me.CB_TRN2_To.Items.Add(New ComboItem(Fields(0), Fields(4) & "♪"))
                     Else
-                        Me.CB_TRN1_From.Items.Add(New ComboItem(JPF(0), JPF(4)))
-                        Me.CB_TRN1_To.Items.Add(New ComboItem(JPF(0), JPF(4)))
-                        Me.CB_TRN2_From.Items.Add(New ComboItem(JPF(0), JPF(4)))
-                        Me.CB_TRN2_To.Items.Add(New ComboItem(JPF(0), JPF(4)))
+                        Me.CB_TRN1_From.Items.Add(New ComboItem(Fields(0), Fields(4)))
+                        Me.CB_TRN1_To.Items.Add(New ComboItem(Fields(0), Fields(4)))
+                        Me.CB_TRN2_From.Items.Add(New ComboItem(Fields(0), Fields(4)))
+                        Me.CB_TRN2_To.Items.Add(New ComboItem(Fields(0), Fields(4)))
                     End If
             End Select
 
@@ -73,7 +73,7 @@ Public Class Setting
         Me.CB_TRN1_To.Items.RemoveAt(Me.CB_TRN1_To.FindStringExact(LangCheck(Split(Lang(0), ",")(0), True)))
         Me.CB_TRN2_To.Items.RemoveAt(Me.CB_TRN2_To.FindStringExact(LangCheck(Split(Lang(0), ",")(0), True)))
         ' On a DropDownList, setting Text selects only an item with exactly that text, ♪ mark
-        ' included, so LangCheck is called with way True. An unknown code gives "" and leaves no
+        ' included, so LangCheck is called with speakMark True. An unknown code gives "" and leaves no
         ' item selected.
         Me.CB_TRN1_From.Text = LangCheck(My.Settings.S_TRA1_From, True)
         Me.CB_TRN1_To.Text = LangCheck(My.Settings.S_TRA1_To, True)
@@ -108,23 +108,23 @@ Public Class Setting
         RegKey1.Close()
     End Sub
     ''' <summary>
-    ''' Returns the display name for code nm in the UI language, with ♪ added when way is True and
-    ''' field 1 is non-empty. Returns "" when no line has that code.
+    ''' Returns the display name for code in the UI language, with ♪ added when speakMark is True
+    ''' and field 1 is non-empty. Returns "" when no line has that code.
     ''' </summary>
-    Function LangCheck(nm As String, way As Boolean) As String 'way 1=speak 0=text
-        Dim JPF As String()
+    Function LangCheck(code As String, speakMark As Boolean) As String
+        Dim Fields As String()
         Dim Lang As String()
         Lang = Split(My.Settings.S_LanguageCode, vbCrLf)
         For i = 0 To Lang.Count - 1
-            JPF = Split(Lang(i), ",")
-            If (JPF(0) = nm) Then
+            Fields = Split(Lang(i), ",")
+            If (Fields(0) = code) Then
                 Select Case Mid(Threading.Thread.CurrentThread.CurrentUICulture.Name, 1, 2)
                     Case "ja"
-                        If way And Not (JPF(1) = "") Then Return JPF(2) & "♪" Else Return JPF(2)
+                        If speakMark And Not (Fields(1) = "") Then Return Fields(2) & "♪" Else Return Fields(2)
                     Case "zh"
-                        If way And Not (JPF(1) = "") Then Return JPF(3) & "♪" Else Return JPF(3)
+                        If speakMark And Not (Fields(1) = "") Then Return Fields(3) & "♪" Else Return Fields(3)
                     Case Else
-                        If way And Not (JPF(1) = "") Then Return JPF(4) & "♪" Else Return JPF(4)
+                        If speakMark And Not (Fields(1) = "") Then Return Fields(4) & "♪" Else Return Fields(4)
                 End Select
 
             End If
@@ -142,9 +142,9 @@ Public Class Setting
     End Sub
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
-        Dim JPF1 As ComboItem
-        Dim JPF2 As ComboItem
-        Dim JPF5 As ComboItem
+        Dim TRN1_FromItem As ComboItem
+        Dim TRN1_ToItem As ComboItem
+        Dim TRN2_ToItem As ComboItem
 
         ' Entered credentials must obtain a token before anything is saved. On failure the handler
         ' exits and no setting changes.
@@ -201,23 +201,23 @@ Public Class Setting
             Me.TB_ClientSecret.Text = ""
             F_Main.GetToken()
         End If
-        JPF1 = Me.CB_TRN1_From.SelectedItem
-        JPF2 = Me.CB_TRN1_To.SelectedItem
-        JPF5 = Me.CB_TRN2_To.SelectedItem
+        TRN1_FromItem = Me.CB_TRN1_From.SelectedItem
+        TRN1_ToItem = Me.CB_TRN1_To.SelectedItem
+        TRN2_ToItem = Me.CB_TRN2_To.SelectedItem
 
         If (Me.CB_Regist.Checked = True) Then My.Settings.S_Regist = False Else My.Settings.S_Regist = True
         My.Settings.S_client_id = Me.TB_ClientID.Text
         My.Settings.S_client_secret = Me.TB_ClientSecret.Text
         ' SelectedItem is Nothing when no item matched, and then ItemCode throws before anything
         ' is saved.
-        My.Settings.S_TRA1_From = JPF1.ItemCode
-        My.Settings.S_TRA1_To = JPF2.ItemCode
+        My.Settings.S_TRA1_From = TRN1_FromItem.ItemCode
+        My.Settings.S_TRA1_To = TRN1_ToItem.ItemCode
         My.Settings.S_TRA1_Speak = Me.CB_TRA1_Speak.Checked
         My.Settings.S_TRA1_Copy = Me.CB_TRA1_Copy.Checked
         My.Settings.S_TRA1_Notif = Me.CB_TRA1_Notifi.Checked
         My.Settings.S_TRA1_Window = Me.CB_TRA1_Show.Checked
         My.Settings.S_SubTrans = Me.CB_SubTrans.Checked
-        My.Settings.S_TRA2_To = JPF5.ItemCode
+        My.Settings.S_TRA2_To = TRN2_ToItem.ItemCode
         My.Settings.S_TRA2_Speak = Me.CB_TRA2_Speak.Checked
         My.Settings.S_TRA2_Copy = Me.CB_TRA2_Copy.Checked
         My.Settings.S_TRA2_Notif = Me.CB_TRA2_Notifi.Checked
