@@ -934,7 +934,7 @@ Public Class F_Main
         ' '&' is sent as a full-width ampersand. encodeURIComponent escapes the rest of the query
         ' value, '+' and '#' included, so that nothing in it ends or splits the value.
         url = Replace(url, "&", "＆")
-        Dim vbs = CreateObject("ScriptControl")
+        Dim vbs = CreateObject("MSScriptControl.ScriptControl")
         vbs.Language = "JScript"
         Dim js = vbs.CodeObject
         URLChange = js.encodeURIComponent(url)

@@ -1,7 +1,7 @@
 ' Stand-in for the COM ScriptControl (MSScriptControl) that F_Main.URLChange creates: there is
-' no COM here, so CreateObject("ScriptControl") finds this class by its ProgId. It offers what
-' URLChange uses: Language, CodeObject and JScript's encodeURIComponent.
-<Runtime.InteropServices.ProgId("ScriptControl")>
+' no COM here, so CreateObject("MSScriptControl.ScriptControl") finds this class by its ProgId.
+' It offers what URLChange uses: Language, CodeObject and JScript's encodeURIComponent.
+<Runtime.InteropServices.ProgId("MSScriptControl.ScriptControl")>
 Public Class ScriptControl
     Public Property Language As String
 
