@@ -1,7 +1,7 @@
 Imports ClipBoardTranslator
 Imports ClipBoardTranslator.My
 
-''' <summary>Jobs 2, 3 and 4: a text copied twice, the checks on a copy, a web address copied twice.</summary>
+''' <summary>A text copied twice, the checks on a copy, a web address copied twice.</summary>
 Public Class CopyTests
 
     Private Shared Sub Rules(Optional ByVal regist As Boolean = False)

@@ -1,7 +1,7 @@
 Imports ClipBoardTranslator
 Imports ClipBoardTranslator.My
 
-''' <summary>Jobs 7 and 11: the result panel's speaking and the balloon click.</summary>
+''' <summary>The result panel's speaking and the balloon click.</summary>
 Public Class ResultTests
     Private Declare Function mciSendString Lib "winmm.dll" Alias "mciSendStringA" (ByVal command As String, ByVal answer As String, ByVal length As Integer, ByVal callback As Integer) As Integer
 

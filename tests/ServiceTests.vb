@@ -2,7 +2,7 @@ Imports System.IO
 Imports ClipBoardTranslator
 Imports ClipBoardTranslator.My
 
-''' <summary>The translator service calls, the update check (job 9) and the settings dialog (job 8).</summary>
+''' <summary>The translator service calls, the update check and the settings dialog.</summary>
 Public Class ServiceTests
 
     <Fact>

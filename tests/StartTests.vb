@@ -2,7 +2,7 @@ Imports System.IO
 Imports ClipBoardTranslator
 Imports ClipBoardTranslator.My
 
-''' <summary>Jobs 1, 5, 6 and 12: start, tray menu, tray click, exit; the quota and text rules.</summary>
+''' <summary>Start, tray menu, tray click, exit; the quota and text rules.</summary>
 Public Class StartTests
 
     <Fact>
